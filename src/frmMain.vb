@@ -309,6 +309,12 @@ Public Class frmMain
     End Function
 
     Private Sub btnOutFolder_Click(sender As Object, e As EventArgs) Handles btnOutFolder.Click
+        Dim dialog = New FolderBrowserDialog()
+        dialog.SelectedPath = txtOutFolder.Text
+        If dialog.ShowDialog() = DialogResult.OK Then
+            ' ExtractFile joins the folder and the name directly, so the folder ends in a separator.
+            txtOutFolder.Text = dialog.SelectedPath + Path.DirectorySeparatorChar
+        End If
     End Sub
 
     Private Sub RadioButton1_CheckedChanged(sender As Object, e As EventArgs) Handles rbPC.CheckedChanged

@@ -9,8 +9,8 @@ Public Class frmPatcher
         dialog.SelectedPath = "E:\PS4\RE7\EXTRACTED\"
         If dialog.ShowDialog() = DialogResult.OK Then
             lvFiles.Items.Clear()
-            ' The trailing backslash keeps the prefix removal in PopulateList working.
-            txtOutFolder.Text = dialog.SelectedPath + "\"
+            ' The trailing separator keeps the prefix removal in PopulateList working.
+            txtOutFolder.Text = dialog.SelectedPath + Path.DirectorySeparatorChar
             PopulateList(txtOutFolder.Text)
         End If
     End Sub
@@ -20,7 +20,7 @@ Public Class frmPatcher
         Dim i As Integer = 0
         For Each fil In allFiles
             ' Removing the folder prefix only leaves a clean relative path when the folder ends in
-            ' a backslash.
+            ' the directory separator.
             Dim rPath = fil.FullName.Replace(path, "").Replace("\", "/")
             Dim hashlower = r7gethash(rPath.ToLower(), &HFFFFFFFFUI)
             Dim hashupper = r7gethash(rPath.ToUpper(), &HFFFFFFFFUI)
@@ -42,6 +42,13 @@ Public Class frmPatcher
         End Using
         Return num
     End Function
+    Private Sub btnBinaryLoad_Click(sender As Object, e As EventArgs) Handles btnBinaryLoad.Click
+        Dim dialog = New SaveFileDialog()
+        dialog.Filter = "RE7 (*.*)|*.*"
+        If dialog.ShowDialog() = DialogResult.OK Then
+            txtBinaryPath.Text = dialog.FileName
+        End If
+    End Sub
     Private Sub btnMakePatch_Click(sender As Object, e As EventArgs) Handles btnMakePatch.Click
         If MessageBox.Show("Please make sure you know all filesnames you want to pack!If you want to pack unk files, game will ignore them, since this is make patch file tool, not repacker!! So do you want to continue ??", "No Unknow Files", System.Windows.Forms.MessageBoxButtons.YesNo, System.Windows.Forms.MessageBoxIcon.Warning) = System.Windows.Forms.DialogResult.No Then
             Exit Sub

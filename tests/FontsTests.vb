@@ -1,0 +1,47 @@
+Public Class FontsTests
+    Implements IDisposable
+
+    Private ReadOnly files As New TestFiles
+    Private ReadOnly font As String = Path.Combine(files.Folder, "font")
+    Private ReadOnly original As Byte() = File.ReadAllBytes("/usr/share/fonts/truetype/dejavu/DejaVuSans.ttf")
+    Private ReadOnly fonts As New frmFonts
+
+    Sub New()
+        File.WriteAllBytes(font & ".ttf", original)
+        fonts.Show()
+    End Sub
+
+    <Fact>
+    Public Sub EncryptThenDecryptGivesBackTheFontAndKeepsTheEarlierOft()
+        File.WriteAllBytes(font & ".oft.1", {1, 2, 3})
+        fonts.txtLoadedFile.Text = font & ".ttf"
+        Dialogs.Answer("OK", AddressOf fonts.btnMakeOTF.PerformClick)
+        Assert.Equal({1, 2, 3}, File.ReadAllBytes(font & ".oft.1.BAK"))
+        Assert.Equal(original.Length + 4, New FileInfo(font & ".oft.1").Length)
+        fonts.txtLoadedFile.Text = font & ".oft.1"
+        Dialogs.Answer("OK", AddressOf fonts.btnMakeTTF.PerformClick)
+        Assert.Equal(original, File.ReadAllBytes(font & ".ttf"))
+    End Sub
+
+    <Fact>
+    Public Sub PreviewIsOfferedForATtfAndDrawsIt()
+        File.WriteAllBytes(font & ".oft.1", original)
+        Dialogs.Answer("Open", AddressOf fonts.btnLoadFile.PerformClick, font & ".oft.1")
+        Assert.False(fonts.btnFontPrev.Enabled)
+        Dialogs.Answer("Open", AddressOf fonts.btnLoadFile.PerformClick, font & ".ttf")
+        Assert.True(fonts.btnFontPrev.Enabled)
+        fonts.btnFontPrev.PerformClick()
+        Dim box = fonts.PictureBox1
+        Using screen As New Bitmap(box.Width, box.Height)
+            Using g = Graphics.FromImage(screen)
+                g.CopyFromScreen(box.PointToScreen(Point.Empty), Point.Empty, box.Size)
+            End Using
+            Assert.Contains(Enumerable.Range(0, box.Width * box.Height).Select(Function(i) screen.GetPixel(i Mod box.Width, i \ box.Width).GetBrightness()), Function(b) b < 0.2)
+        End Using
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        fonts.Close()
+        files.Dispose()
+    End Sub
+End Class
