@@ -31,6 +31,7 @@ Public Class FontsTests
         Dialogs.Answer("Open", AddressOf fonts.btnLoadFile.PerformClick, font & ".ttf")
         Assert.True(fonts.btnFontPrev.Enabled)
         fonts.btnFontPrev.PerformClick()
+        Application.DoEvents()
         Dim box = fonts.PictureBox1
         Using screen As New Bitmap(box.Width, box.Height)
             Using g = Graphics.FromImage(screen)
