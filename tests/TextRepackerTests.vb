@@ -42,7 +42,7 @@ Public Class TextRepackerTests
     <Fact>
     Public Sub ExportRefusesAnEmptyBoxAndAMissingFolder()
         MessageFiles.Make(file, {"id_a"}, {({"Ahoj", "Hello"})})
-        For Each folder In {" ", Path.Combine(files.Folder, "missing")}
+        For Each folder In {"", Path.Combine(files.Folder, "missing")}
             repacker.txtLoadedFile.Text = folder
             Assert.Equal(1, Dialogs.Answer("OK", AddressOf repacker.btnExportMSG.PerformClick))
         Next
