@@ -12,7 +12,7 @@ Public Class frmFonts
         encrypt
     End Enum
 
-    Private Sub FontFileManager(fromFile As String, toFile As String)
+    Private Function FontFileManager(fromFile As String, toFile As String) As Boolean
         Try
             ' Each path is quoted so that spaces in it keep it a single argument.
             Dim args As String = Chr(34) & fromFile & Chr(34) & " " & Chr(34) & toFile & Chr(34)
@@ -23,10 +23,17 @@ Public Class frmFonts
             myProcess.StartInfo.RedirectStandardOutput = True
             myProcess.StartInfo.CreateNoWindow = True
             myProcess.Start()
+            ' The output is read so that the tool never stalls on a full pipe, and the tool is
+            ' waited for, so its file is whole when the caller reads it.
+            myProcess.StandardOutput.ReadToEnd()
+            myProcess.WaitForExit()
+            myProcess.Dispose()
+            Return True
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
+            Return False
         End Try
-    End Sub
+    End Function
 
     Private Sub frmFonts_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' The embedded tool is written out only when missing, and an existing copy is reused as
@@ -46,8 +53,7 @@ Public Class frmFonts
 
         If LoadFile.ShowDialog() = DialogResult.OK Then
             txtLoadedFile.Text = LoadFile.FileName
-            ' Matches "ttf" anywhere in the full path, case-sensitively.
-            If LoadFile.FileName.Contains("ttf") Then
+            If LoadFile.FileName.ToLower.EndsWith(".ttf") Then
                 btnFontPrev.Enabled = True
             Else
                 btnFontPrev.Enabled = False
@@ -60,6 +66,11 @@ Public Class frmFonts
         ' For example "a.oft.1" becomes "a"; the tool writes to "a" and the TrueType result goes
         ' to "a.ttf".
         Dim tmpFonter As String = txtLoadedFile.Text.Replace(".oft.1", "")
+        ' Without the suffix the tool's output would be the loaded file itself.
+        If tmpFonter = txtLoadedFile.Text Then
+            MsgBox("Load a .oft.1 file!", MsgBoxStyle.Critical)
+            Exit Sub
+        End If
 
         If File.Exists(tmpFonter & ".ttf") = True Then
             File.Delete(tmpFonter & ".ttf")
@@ -71,10 +82,9 @@ Public Class frmFonts
             File.Delete(tmpFonter)
         End If
 
-        FontFileManager(txtLoadedFile.Text, tmpFonter)
+        If Not FontFileManager(txtLoadedFile.Text, tmpFonter) Then Exit Sub
 
-        ' FontFileManager returns as soon as the tool starts and does not wait for it, so this
-        ' pause is the only delay before the tool's output is read below.
+        ' FontFileManager has waited for the tool to exit, so its output is whole when read below.
         System.Threading.Thread.Sleep(1000)
 
         'first remove OTF.1 header and just convert file to TTF
@@ -98,6 +108,11 @@ Public Class frmFonts
         ' For example "a.ttf" becomes "a"; an existing "a.oft.1" is moved to "a.oft.1.BAK",
         ' replacing any older backup.
         Dim tmpFonter As String = txtLoadedFile.Text.Replace(".ttf", "")
+        ' Without the suffix the file written for the tool would be the loaded file itself.
+        If tmpFonter = txtLoadedFile.Text Then
+            MsgBox("Load a .ttf file!", MsgBoxStyle.Critical)
+            Exit Sub
+        End If
         If File.Exists(tmpFonter & ".oft.1") = True Then
             If File.Exists(tmpFonter & ".oft.1.BAK") = True Then
                 File.Delete(tmpFonter & ".oft.1.BAK")
@@ -117,7 +132,7 @@ Public Class frmFonts
         writeFont.Write(loadFnt)
         writeFont.Close()
 
-        FontFileManager(tmpFonter, tmpFonter & ".oft.1")
+        If Not FontFileManager(tmpFonter, tmpFonter & ".oft.1") Then Exit Sub
 
         System.Threading.Thread.Sleep(1000)
 
@@ -134,6 +149,8 @@ Public Class frmFonts
 
         PictureBox1.Refresh()
         CreateBitmap(newFont, txtPrevText.Text)
+        newFont.Dispose()
+        pfc.Dispose()
 
     End Sub
 
@@ -153,6 +170,8 @@ Public Class frmFonts
         Dim Y As Integer = 20
 
         myGraphics.DrawString(strText, newFont, solidbrush, X, Y)
+        myGraphics.Dispose()
+        solidbrush.Dispose()
 
     End Sub
 

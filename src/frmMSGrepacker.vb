@@ -63,7 +63,7 @@ Public Class frmMSGrepacker
         If pos > 0 Then
             Dim newsubtext As Boolean = False
             Dim textin As String = sr.ReadLine
-            If textin.Contains(headermatch) Then
+            If textin IsNot Nothing AndAlso textin.Contains(headermatch) Then
                 ' The prefix is cut off by its length, so everything after the "=" becomes the new
                 ' string. TextCrLfReplacer in pack mode reverses the unpack applied on export.
                 textin = textin.Substring(headermatch.Length)

@@ -81,7 +81,7 @@ Public Class frmMain
             Dim dumm2 As UInt32 = br.ReadUInt32
 
             Dim filename As String = CStr(fileHash)
-            If fileHash = 1270093082 Then MsgBox(offset)
+            If fileHash = 1270093082 Then txtLog.Items.Add(offset)
             ' Hash list keys are the decimal text of the hash. Entries without a match are named
             ' after their offset, e.g. "4096.dat".
             If FileNames.TryGetValue(CStr(fileHash), filename) = True Then
@@ -132,10 +132,10 @@ Public Class frmMain
             lvFiles.Items.Clear()
             txtBinaryPath.Text = opPak.FileName
             ReadFile(opPak.FileName)
+            btnRepack.Enabled = True
+            btnExtractAll.Enabled = True
+            txtLog.Items.Add("Loaded Binary File : " & txtBinaryPath.Text)
         End If
-        btnRepack.Enabled = True
-        btnExtractAll.Enabled = True
-        txtLog.Items.Add("Loaded Binary File : " & txtBinaryPath.Text)
     End Sub
 
     Private Sub btnFilter_Click(sender As Object, e As EventArgs) Handles btnFilter.Click
@@ -225,10 +225,11 @@ Public Class frmMain
     End Sub
 
     Private Sub btnExtractTextures_Click(sender As Object, e As EventArgs) Handles btnExtractTextures.Click
-        Dim d As New DirectoryInfo("E:\Cestiny\RE7\PAK")
+        Dim d As New DirectoryInfo(txtOutFolder.Text)
         Dim Files As IO.FileInfo() = d.GetFiles("*.tex.*", SearchOption.AllDirectories)
         For Each x As IO.FileInfo In Files
-            MakeDDS(x.FullName)
+            ' Skips the .dds files that an earlier run wrote beside the textures.
+            If x.Extension <> ".dds" Then MakeDDS(x.FullName)
         Next
         MsgBox("Done..", vbInformation)
     End Sub
@@ -258,14 +259,18 @@ Public Class frmMain
             ' Texture layout is guessed from the data size: DXT1 takes half a byte per pixel and
             ' DXT5 one byte, so 128x64 = 8192 pixels means DXT1 when EndSection is 4096 and DXT5
             ' when it is 8192.
-            If (width * height) = EndSection * 2 Then
+            If (CInt(width) * height) = EndSection * 2 Then
                 bw.Write(My.Resources.DXT1)
                 bw.Write(br.ReadBytes(EndSection))
-            ElseIf (width * height) = EndSection Then
+            ElseIf (CInt(width) * height) = EndSection Then
                 bw.Write(My.Resources.DXT5)
                 bw.Write(br.ReadBytes(EndSection))
             Else
                 txtLog.Items.Add("File " & fname & " has unknow DDS format!.")
+                br.Close()
+                bw.Close()
+                File.Delete(fname & ".dds")
+                Exit Sub
             End If
             ' In the standard DDS layout, offset 12 is height, 16 is width, 20 is the linear size
             ' and 28 is the mipmap count, overwriting those fields of the copied template header.

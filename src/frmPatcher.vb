@@ -10,7 +10,7 @@ Public Class frmPatcher
         If dialog.ShowDialog() = DialogResult.OK Then
             lvFiles.Items.Clear()
             ' The trailing separator keeps the prefix removal in PopulateList working.
-            txtOutFolder.Text = dialog.SelectedPath + Path.DirectorySeparatorChar
+            txtOutFolder.Text = dialog.SelectedPath.TrimEnd(Path.DirectorySeparatorChar) + Path.DirectorySeparatorChar
             PopulateList(txtOutFolder.Text)
         End If
     End Sub

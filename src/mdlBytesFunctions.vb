@@ -26,8 +26,9 @@ Module mdlBytesFunctions
         'Convert from string to hex string
         Dim hexString As String = Nothing
         For i As Integer = 0 To text.Length - 1
-            ' Uppercased to match Bytes_To_String, because Replace compares case-sensitively.
-            hexString += Asc(text.Substring(i, 1)).ToString("x").ToUpper
+            ' Two uppercase digits at least, like Bytes_To_String, because Replace compares
+            ' case-sensitively.
+            hexString += Asc(text.Substring(i, 1)).ToString("X2")
         Next
         Return hexString
     End Function
@@ -39,8 +40,9 @@ Module mdlBytesFunctions
         Dim withFix As String = StringToHex(withs)
 
         Dim whatFix As String = StringToHex(what)
-        ' An empty withs deletes each match; an empty what makes Replace throw.
-        hexRes = bytesSTR.Replace(whatFix, withFix)
+        ' Only matches that start on a byte boundary are replaced. An empty withs deletes each
+        ' match; an empty what puts withs in front of the data.
+        hexRes = System.Text.RegularExpressions.Regex.Replace(bytesSTR, "\G((?:..)*?)" & whatFix, "${1}" & withFix)
 
         Dim result() As Byte = HexToByteArray(hexRes)
 

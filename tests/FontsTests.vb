@@ -24,6 +24,28 @@ Public Class FontsTests
     End Sub
 
     <Fact>
+    Public Sub MakeTtfWaitsForASlowTool()
+        Dim slowCopy = Path.Combine(files.Folder, "slow-copy")
+        File.WriteAllText(slowCopy, "#!/bin/sh" & vbLf & "sleep 2; cp ""$1"" ""$2""" & vbLf)
+        Process.Start("chmod", "+x " & slowCopy).WaitForExit()
+        GetType(frmFonts).GetField("pathToFonter", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(fonts, slowCopy)
+        File.WriteAllBytes(font & ".oft.1", New Byte() {1, 2, 3, 4}.Concat(original).ToArray())
+        fonts.txtLoadedFile.Text = font & ".oft.1"
+        Dialogs.Answer("OK", AddressOf fonts.btnMakeTTF.PerformClick)
+        Assert.Equal(original, File.ReadAllBytes(font & ".ttf"))
+    End Sub
+
+    <Fact>
+    Public Sub ConversionsRefuseAFileWithoutTheirSuffixAndKeepIt()
+        For Each button In {fonts.btnMakeTTF, fonts.btnMakeOTF}
+            fonts.txtLoadedFile.Text = font & ".otf"
+            File.WriteAllBytes(font & ".otf", original)
+            Assert.Equal(1, Dialogs.Answer("OK", AddressOf button.PerformClick))
+            Assert.Equal(original, File.ReadAllBytes(font & ".otf"))
+        Next
+    End Sub
+
+    <Fact>
     Public Sub PreviewIsOfferedForATtfAndDrawsIt()
         File.WriteAllBytes(font & ".oft.1", original)
         Dialogs.Answer("Open", AddressOf fonts.btnLoadFile.PerformClick, font & ".oft.1")

@@ -57,12 +57,14 @@ Public Class TextRepackerTests
     End Sub
 
     <Fact>
-    Public Sub LineWithoutItsPrefixKeepsTheOldText()
+    Public Sub LineWithoutItsPrefixOrAMissingLineKeepsTheOldText()
         MessageFiles.Make(file, {"id_a", "id_b"}, {({"A0", "A1"}), ({"B0", "B1"})})
         Export()
         Import("no prefix here", "1:id_b=B1 edited")
         Assert.Contains("does not contain header 0:id_a=", repacker.txtLog.Text)
         Assert.Equal({"0:id_a=A1", "1:id_b=B1 edited"}, Export())
+        Import("0:id_a=A1 edited")
+        Assert.Equal({"0:id_a=A1 edited", "1:id_b=B1 edited"}, Export())
     End Sub
 
     <Fact>

@@ -3,11 +3,11 @@ Imports System.IO
 Namespace BinaryOperations
 Public Class GlobalOps
     Public Shared Function GetProperDimentionSizeForDDSxenon(dimention As UInt32) As UInt32
-        ' Rounds up to the next multiple of 128 in steps of 2, e.g. 200 becomes 256; multiples of
-        ' 128, including 0, return unchanged.
+        ' Rounds up to the next multiple of 128, e.g. 201 becomes 256; multiples of 128, including
+        ' 0, return unchanged.
         If (dimention Mod 128) Then
             Do While (dimention Mod 128)
-                dimention += 2
+                dimention += 1
             Loop
             Return dimention
         Else
@@ -59,10 +59,10 @@ Public Class GlobalOps
                 ' Steps back after the end-of-data check so the pair is read from its start.
                 isteam.Seek(-1, SeekOrigin.Current)
                 If Not rb = -1 Then
-                    isteam.Read(bt2rev, 0, 2)
-                    ' Swaps each 16-bit pair, e.g. 01 02 03 04 becomes 02 01 04 03.
-                    Array.Reverse(bt2rev)
-                    ousteam.Write(bt2rev, 0, 2)
+                    Dim count As Integer = isteam.Read(bt2rev, 0, 2)
+                    ' Swaps each 16-bit pair, e.g. 01 02 03 04 05 becomes 02 01 04 03 05.
+                    Array.Reverse(bt2rev, 0, count)
+                    ousteam.Write(bt2rev, 0, count)
                 Else
                     Exit Do
                 End If
