@@ -308,7 +308,7 @@ Public Class frmMain
         ' The string is hashed as UTF-16 little-endian bytes.
         Dim m_Bytes As Byte() = System.Text.Encoding.Unicode.GetBytes(m_String)
         Using m_Stream As New System.IO.MemoryStream(m_Bytes)
-            m_Input_HashCode = MurMurHash3.Hash(m_Stream, seed)
+            m_Input_HashCode = HashDepot.MurmurHash3.Hash32(m_Stream, seed)
         End Using
         Return m_Input_HashCode
     End Function

@@ -1,7 +1,7 @@
 Imports System.IO
 Imports System.Runtime.InteropServices
 Imports System.Text
-Imports MurMurHash3
+Imports HashDepot
 
 Public Class frmPatcher
     Private Sub btnOutFolder_Click(sender As Object, e As EventArgs) Handles btnOutFolder.Click
@@ -38,7 +38,7 @@ Public Class frmPatcher
         ' the result.
         Dim bytes() As Byte = Encoding.Unicode.GetBytes(m_String)
         Using stream As MemoryStream = New MemoryStream(bytes)
-            num = MurMurHash3.Hash(stream, seed)
+            num = MurmurHash3.Hash32(stream, seed)
         End Using
         Return num
     End Function
