@@ -175,7 +175,7 @@ Public Class frmFonts
 
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles btnFontPrev.Click
+    Private Sub btnFontPrev_Click(sender As Object, e As EventArgs) Handles btnFontPrev.Click
         prevFont(txtLoadedFile.Text)
     End Sub
 

@@ -752,7 +752,7 @@ Public Class frmMSGrepacker
         MessageBox.Show("Done")
     End Sub
 
-    Private Sub btnFolderLoad_Click(sender As Object, e As EventArgs) Handles btnLoadFolder.Click
+    Private Sub btnLoadFolder_Click(sender As Object, e As EventArgs) Handles btnLoadFolder.Click
 
         Dim browser As New FolderBrowserDialog
         If browser.ShowDialog = Windows.Forms.DialogResult.OK Then

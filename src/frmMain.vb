@@ -322,7 +322,7 @@ Public Class frmMain
         End If
     End Sub
 
-    Private Sub RadioButton1_CheckedChanged(sender As Object, e As EventArgs) Handles rbPC.CheckedChanged
+    Private Sub rbPC_CheckedChanged(sender As Object, e As EventArgs) Handles rbPC.CheckedChanged
         filenamesFile = ""
     End Sub
 
