@@ -719,10 +719,10 @@ Public Class frmMSGrepacker
         End If
         ' Every "*.msg.12" file under the folder is exported, always with language index 1. A
         ' failing file is reported and skipped.
-        Dim files_2() As String = Directory.GetFiles(folderIn, "*.msg.12", SearchOption.AllDirectories)
-        If files_2.Length > 0 Then
-            For i = 0 To files_2.Length - 1
-                Extract_MSG(files_2(i), 1)
+        Dim files() As String = Directory.GetFiles(folderIn, "*.msg.12", SearchOption.AllDirectories)
+        If files.Length > 0 Then
+            For i = 0 To files.Length - 1
+                Extract_MSG(files(i), 1)
             Next
         End If
         MessageBox.Show("Done")
@@ -741,12 +741,12 @@ Public Class frmMSGrepacker
             MessageBox.Show("Folder " + folderIn + " does not exist!")
             Exit Sub
         End If
-        Dim files_2() As String = Directory.GetFiles(folderIn, "*.msg.12", SearchOption.AllDirectories)
-        If files_2.Length > 0 Then
-            For i = 0 To files_2.Length - 1
+        Dim files() As String = Directory.GetFiles(folderIn, "*.msg.12", SearchOption.AllDirectories)
+        If files.Length > 0 Then
+            For i = 0 To files.Length - 1
                 ' Language index 1 must match the one used for export, since the text lines are
                 ' paired with that language's pointers.
-                Import_MSG(files_2(i), 1)
+                Import_MSG(files(i), 1)
             Next
         End If
         MessageBox.Show("Done")

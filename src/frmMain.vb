@@ -63,14 +63,14 @@ Public Class frmMain
         Dim br As New Reader(fileIn, Endian.Little, 0)
         Dim v1 As UInt32 = br.ReadUInt32 ' re 3000
         Dim v2 As UInt32 = br.ReadUInt32 ' first File Index 
-        Dim v3 As UInt32 = br.ReadUInt32 ' Number of files
+        Dim fileCount As UInt32 = br.ReadUInt32 ' Number of files
         Dim v4 As UInt32 = br.ReadUInt32 ' 1000
         lvFiles.BeginUpdate()
         Dim knownFName As Integer = 0
         Dim unknownFname As Integer = 0
-        ' Each table entry is 48 bytes, read back to back straight after the 16-byte header. v3 -
-        ' 1 widens to Long, so an archive with zero files runs no iterations.
-        For i As Long = 0 To v3 - 1
+        ' Each table entry is 48 bytes, read back to back straight after the 16-byte header.
+        ' fileCount - 1 widens to Long, so an archive with zero files runs no iterations.
+        For i As Long = 0 To fileCount - 1
             Dim fileHash As UInt32 = br.ReadUInt32 ' name hash
             Dim seed As UInt32 = br.ReadUInt32
             Dim offset As UInt64 = br.ReadUInt64
@@ -91,15 +91,15 @@ Public Class frmMain
                 unknownFname += 1
             End If
             '##############################################################################
-            Dim y As New fileEntry
-            y.id = i
-            y.cSize = cSize
-            y.uSize = uSize
-            y.offset = offset
-            y.fName = filename
-            y.dumm1 = dumm1
-            y.dumm2 = dumm2
-            fileEntries.Add(y)
+            Dim entry As New fileEntry
+            entry.id = i
+            entry.cSize = cSize
+            entry.uSize = uSize
+            entry.offset = offset
+            entry.fName = filename
+            entry.dumm1 = dumm1
+            entry.dumm2 = dumm2
+            fileEntries.Add(entry)
             '##############################################################################
             Dim lvItem = lvFiles.Items.Add(i)
             lvItem.UseItemStyleForSubItems = False
@@ -247,7 +247,7 @@ Public Class frmMain
             Dim width As UInt16 = br.ReadUInt16 ' Width of texture
             Dim height As UInt16 = br.ReadUInt16 ' height texture
             Dim v4 As UInt16 = br.ReadUInt16 ' just a WORD (2 bytes) very small value ??? may be texture's depth
-            Dim v5 As SByte = br.ReadInt8 ' should be a number of mipmap levels(s) , but 0 for all UTM files ?????
+            Dim mipmapCount As SByte = br.ReadInt8 ' should be a number of mipmap levels(s) , but 0 for all UTM files ?????
             Dim v6 As SByte = br.ReadInt8 ' of DDS. 0xB-0xD = DXT1; other - 0xFF:0xFF:0xFF:0xFF = DXT5 : 0x20 = small(egc tex.10) or LUT(egc chr/gc031/tex.15 or tex.16) DDS for shooting particles and/or on-screen effects
             Dim texFmt As UInt64 = br.ReadUInt64
             Dim texUnk As UInt64 = br.ReadUInt64
@@ -279,7 +279,7 @@ Public Class frmMain
             bw.WriteUInt32(width)
             bw.WriteUInt32(EndSection)
             bw.Seek(28)
-            bw.WriteUInt32(v5)
+            bw.WriteUInt32(mipmapCount)
             ' Offset 88 is the pixel format's RGB bit count in the standard DDS layout.
             bw.Seek(88)
             bw.WriteUInt32(8 * DataLen / width)

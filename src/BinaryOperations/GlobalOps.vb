@@ -50,36 +50,36 @@ Public Class GlobalOps
     End Sub
     Public Shared Function Byte2ReversMemory(ByVal fileInB() As Byte) As Byte()
         Try
-            Dim isteam As New MemoryStream(fileInB)
-            Dim ousteam As New MemoryStream()
-            Dim bt2rev(1) As Byte
-            Dim rb As Integer = 0
-            Do While Not rb = -1
-                rb = isteam.ReadByte
+            Dim inputStream As New MemoryStream(fileInB)
+            Dim outputStream As New MemoryStream()
+            Dim pair(1) As Byte
+            Dim firstByte As Integer = 0
+            Do While Not firstByte = -1
+                firstByte = inputStream.ReadByte
                 ' Steps back after the end-of-data check so the pair is read from its start.
-                isteam.Seek(-1, SeekOrigin.Current)
-                If Not rb = -1 Then
-                    Dim count As Integer = isteam.Read(bt2rev, 0, 2)
+                inputStream.Seek(-1, SeekOrigin.Current)
+                If Not firstByte = -1 Then
+                    Dim count As Integer = inputStream.Read(pair, 0, 2)
                     ' Swaps each 16-bit pair, e.g. 01 02 03 04 05 becomes 02 01 04 03 05.
-                    Array.Reverse(bt2rev, 0, count)
-                    ousteam.Write(bt2rev, 0, count)
+                    Array.Reverse(pair, 0, count)
+                    outputStream.Write(pair, 0, count)
                 Else
                     Exit Do
                 End If
 
             Loop
-            isteam.Close()
-            ousteam.Close()
-            Return ousteam.ToArray()
+            inputStream.Close()
+            outputStream.Close()
+            Return outputStream.ToArray()
         Catch ex As Exception
             ' On error this returns one zero byte, not an empty array.
             Return New Byte(0) {}
         End Try
     End Function
-    Public Shared Function StopProccess(ByVal Proc_es As String)
-        Dim processes() As Process = Diagnostics.Process.GetProcessesByName(Proc_es)
-        For Each proccz In processes
-            proccz.Kill()
+    Public Shared Function StopProccess(ByVal name As String)
+        Dim processes() As Process = Diagnostics.Process.GetProcessesByName(name)
+        For Each proc In processes
+            proc.Kill()
         Next
         ' Returns True only when no process matched; after killing any, it returns False.
         If processes.Count = 0 Then
