@@ -139,10 +139,10 @@ Public Class frmFonts
         MsgBox("Done...", MsgBoxStyle.Information)
     End Sub
 
-    Private Sub prevFont(fname)
+    Private Sub prevFont(fname As String)
 
         Dim pfc As PrivateFontCollection = New PrivateFontCollection
-        pfc.AddFontFile(CStr(fname))
+        pfc.AddFontFile(fname)
         Dim newFont = New System.Drawing.Font(pfc.Families(0),
                                   25, FontStyle.Regular,
                                   GraphicsUnit.Pixel)

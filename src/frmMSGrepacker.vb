@@ -180,9 +180,7 @@ Public Class frmMSGrepacker
         If size Mod num = 0 Then
             Return size
         Else
-            Dim retvar As Integer
-            retvar = ((CInt(size) \ num) + 1) * num
-            Return retvar
+            Return ((size \ num) + 1) * num
         End If
     End Function
 
@@ -365,12 +363,9 @@ Public Class frmMSGrepacker
         ' UInt32, then a UInt32 that must be zero.
         Dim header As ULong = br.ReadUInt64
         Dim zero As ULong = br.ReadUInt64
-        Dim positiontype3 As UInt32 = br.ReadUInt32
-        sub_header_count = positiontype3
-        Dim type_cont As UInt32 = br.ReadUInt32
-        type_count = type_cont
-        Dim langcontaz As UInt32 = br.ReadUInt32
-        lang_count = langcontaz
+        sub_header_count = br.ReadUInt32
+        type_count = br.ReadUInt32
+        lang_count = br.ReadUInt32
         Dim zero2 As UInt32 = br.ReadUInt32
         If zero2 <> Nothing Then
             MessageBox.Show("Problem in header padd!")
@@ -507,12 +502,9 @@ Public Class frmMSGrepacker
         Dim br As New BinaryOperations.Reader(fileIn, BinaryOperations.Endian.Little, 0)
         Dim header As ULong = br.ReadUInt64
         Dim zero As ULong = br.ReadUInt64
-        Dim positiontype3 As UInt32 = br.ReadUInt32
-        sub_header_count = positiontype3
-        Dim type_cont As UInt32 = br.ReadUInt32
-        type_count = type_cont
-        Dim langcontaz As UInt32 = br.ReadUInt32
-        lang_count = langcontaz
+        sub_header_count = br.ReadUInt32
+        type_count = br.ReadUInt32
+        lang_count = br.ReadUInt32
         Dim zero2 As UInt32 = br.ReadUInt32
         If zero2 <> Nothing Then
             MessageBox.Show("Problem in header padd!")

@@ -105,10 +105,10 @@ Public Class frmMain
             lvItem.UseItemStyleForSubItems = False
             ' The order of these subitems fixes the indexes used elsewhere: 1 is the name, 2 the
             ' offset, 3 cSize, 4 uSize, 5 the compressed flag.
-            Dim filenameListViewSubItem = lvItem.SubItems.Add(filename)
-            Dim offsetListViewSubItem = lvItem.SubItems.Add(offset)
-            Dim cSizeListViewSubItem = lvItem.SubItems.Add(cSize)
-            Dim uSizeListViewSubItem = lvItem.SubItems.Add(uSize)
+            lvItem.SubItems.Add(filename)
+            lvItem.SubItems.Add(offset)
+            lvItem.SubItems.Add(cSize)
+            lvItem.SubItems.Add(uSize)
             ItemsBackup.Add(lvItem)
             ' Only a nonzero dumm3 marks an entry as compressed in the list; extraction decides by
             ' comparing the sizes instead.

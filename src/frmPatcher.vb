@@ -26,9 +26,9 @@ Public Class frmPatcher
             Dim hashupper = r7gethash(rPath.ToUpper(), &HFFFFFFFFUI)
             Dim item = lvFiles.Items.Add(CStr(i))
             item.UseItemStyleForSubItems = False
-            Dim psub2 As ListViewItem.ListViewSubItem = item.SubItems.Add(rPath)
-            Dim psub3 As ListViewItem.ListViewSubItem = item.SubItems.Add(CStr(hashlower))
-            Dim psub4 As ListViewItem.ListViewSubItem = item.SubItems.Add(CStr(hashupper))
+            item.SubItems.Add(rPath)
+            item.SubItems.Add(CStr(hashlower))
+            item.SubItems.Add(CStr(hashupper))
             i += 1
         Next
     End Sub
