@@ -52,15 +52,23 @@ Public Class FontsTests
         Assert.False(fonts.btnFontPrev.Enabled)
         Dialogs.Answer("Open", AddressOf fonts.btnLoadFile.PerformClick, font & ".ttf")
         Assert.True(fonts.btnFontPrev.Enabled)
-        fonts.btnFontPrev.PerformClick()
-        Application.DoEvents()
+        ' A late repaint (of the closed dialog's area) may clear the drawing, so it is drawn again
+        ' a few times until the screen shows it.
         Dim box = fonts.PictureBox1
-        Using screen As New Bitmap(box.Width, box.Height)
-            Using g = Graphics.FromImage(screen)
-                g.CopyFromScreen(box.PointToScreen(Point.Empty), Point.Empty, box.Size)
+        Dim drawn = False
+        For attempt = 1 To 10
+            fonts.btnFontPrev.PerformClick()
+            Application.DoEvents()
+            Using screen As New Bitmap(box.Width, box.Height)
+                Using g = Graphics.FromImage(screen)
+                    g.CopyFromScreen(box.PointToScreen(Point.Empty), Point.Empty, box.Size)
+                End Using
+                drawn = Enumerable.Range(0, box.Width * box.Height).Any(Function(i) screen.GetPixel(i Mod box.Width, i \ box.Width).GetBrightness() < 0.2)
             End Using
-            Assert.Contains(Enumerable.Range(0, box.Width * box.Height).Select(Function(i) screen.GetPixel(i Mod box.Width, i \ box.Width).GetBrightness()), Function(b) b < 0.2)
-        End Using
+            If drawn Then Exit For
+            Threading.Thread.Sleep(200)
+        Next
+        Assert.True(drawn)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
